@@ -500,8 +500,8 @@ In3:
         Next
 
         Dim maxCount As Integer = -1
-        maxCount = 0
         For j = 0 To emptyslot
+            maxCount = 0
             tempCal = CalculatedCount(0)
             For index = 0 To emptyslot
                 If tempCal < CalculatedCount(index) Then

@@ -35,6 +35,14 @@ Public Class Form1Tests
     End Sub
 
     <Fact>
+    Public Sub BeamKeepsPathZeroWhenItScoresBest()
+        ' زید forks 39 paths; the VB fork (5) beats path 0 (NN, 3) at first, but NN then PP scores 300.
+        Dim result = Tag(FortyTags, "کے PP 1" & vbLf & "UNK UNK 1",
+            "S0 VB 5" & vbLf & "S0 NN 3" & vbLf & "NN PP 100" & vbLf & "X X 1", "زید کے۔ ")
+        Assert.Equal("زید<NN>کے<PP>۔<NN>", result)
+    End Sub
+
+    <Fact>
     Public Sub WritesEmptyResultsWithoutInput()
         Assert.Equal("", Tag(FortyTags, "UNK UNK 1", "X X 1", Nothing))
     End Sub
