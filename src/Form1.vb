@@ -194,7 +194,8 @@ Public Class Form1
                 temp = ""
                 ' Skips the character after the full stop, usually a space.
                 i = i + 1
-            Else
+            ElseIf temp <> "" Or (corpus(i) <> vbCr And corpus(i) <> vbLf) Then
+                ' Line breaks before a sentence's first word are dropped.
                 temp = temp + corpus(i)
             End If
         Next

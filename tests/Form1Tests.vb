@@ -24,13 +24,14 @@ Public Class Form1Tests
 
     <Fact>
     Public Sub TagsEachSentenceByItsBestPath()
-        ' علی is unknown; اچھا's second row (JJ) wins through a fork; text after the last ۔ is left out.
+        ' علی is unknown; اچھا's second row (JJ) wins through a fork; the CRLF line break does not
+        ' stick to کتاب; text after the last ۔ is left out.
         Dim result = Tag(FortyTags,
             "آیا VB 4" & vbLf & "کتاب NN 6" & vbLf & "اچھا RB 1" & vbLf & "اچھا JJ 5" & vbLf &
             "ہے VB 7" & vbLf & "۔ SM 9" & vbLf & "UNK UNK 1",
             "S0 NN 5" & vbLf & "S0 VB 2" & vbLf & "NN VB 4" & vbLf & "VB SM 8" & vbLf & "NN JJ 6" & vbLf &
             "NN RB 2" & vbLf & "JJ VB 3" & vbLf & "RB VB 3" & vbLf & "X X 1",
-            "علی آیا۔" & vbLf & "کتاب اچھا ہے۔ باقی")
+            "علی آیا۔" & vbCrLf & "کتاب اچھا ہے۔ باقی")
         Assert.Equal("علی<NN>آیا<VB>۔<SM>کتاب<NN>اچھا<JJ>ہے<VB>۔<SM>", result)
     End Sub
 
