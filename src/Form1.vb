@@ -242,27 +242,27 @@ Public Class Form1
         Dim NewText(1000) As String
         seperator(input, NewText)
         Dim j As Integer
-        Dim CurrentTagIndexInTB, CurrentTagIndexInWT, TempTagBigramIndex As Integer
-        inputSentence(CurrentTagIndexInTB)(0).TB.t1 = ""
-        inputSentence(CurrentTagIndexInTB)(0).TB.t2 = "S0"
-        inputSentence(CurrentTagIndexInTB)(0).TB.count = 1
-        inputSentence(CurrentTagIndexInTB)(0).WT.w1 = "Start"
-        inputSentence(CurrentTagIndexInTB)(0).WT.t1 = "S0"
-        inputSentence(CurrentTagIndexInTB)(0).WT.count = 1
-        CurrentTagIndexInTB += 1
+        Dim PathCount, TagBigramIndex, UnknownWord As Integer
+        inputSentence(PathCount)(0).TB.t1 = ""
+        inputSentence(PathCount)(0).TB.t2 = "S0"
+        inputSentence(PathCount)(0).TB.count = 1
+        inputSentence(PathCount)(0).WT.w1 = "Start"
+        inputSentence(PathCount)(0).WT.t1 = "S0"
+        inputSentence(PathCount)(0).WT.count = 1
+        PathCount += 1
         Wcount += 1
-        GoTo In3
-In2:
+        GoTo NextWord
+TagWord:
         ' The bound is fixed when the loop starts, so paths forked for this word are not visited
         ' again.
-        For j = 0 To CurrentTagIndexInTB - 1
+        For j = 0 To PathCount - 1
             If inputSentence(j)(Wcount).WT.w1 = Nothing Then
                 getWTag(NewText(index), AvailTags)
-                TempTagBigramIndex = 0
+                UnknownWord = 0
                 ' Unknown word: this path gets "NN", and 40 forces 39 forks tagged T(0) to T(38).
                 If AvailTags(0) = 0 Then
                     AvailTags(0) = 40
-                    TempTagBigramIndex = 1
+                    UnknownWord = 1
                     inputSentence(j)(Wcount).WT.w1 = NewText(index)
                     inputSentence(j)(Wcount).WT.t1 = "NN"
                     inputSentence(j)(Wcount).WT.count = WT(WTCount - 1).count
@@ -272,33 +272,33 @@ In2:
                     inputSentence(j)(Wcount).WT = WT(AvailTags(1))
                 End If
                 ' Arguments are (current, previous); -1 means the pair is not in TagBigram.txt.
-                CurrentTagIndexInWT = getTagBigram(inputSentence(j)(Wcount).WT.t1, inputSentence(j)(Wcount - 1).WT.t1)
-                If (CurrentTagIndexInWT = -1) Then
+                TagBigramIndex = getTagBigram(inputSentence(j)(Wcount).WT.t1, inputSentence(j)(Wcount - 1).WT.t1)
+                If (TagBigramIndex = -1) Then
                     inputSentence(j)(Wcount).TB.t1 = inputSentence(j)(Wcount - 1).WT.t1
                     inputSentence(j)(Wcount).TB.t2 = inputSentence(j)(Wcount).WT.t1
                     inputSentence(j)(Wcount).TB.count = TB(TTCount - 1).count
                 Else
-                    inputSentence(j)(Wcount).TB = TB(CurrentTagIndexInWT)
+                    inputSentence(j)(Wcount).TB = TB(TagBigramIndex)
                 End If
                 If AvailTags(0) > 1 Then
                     For i = 0 To AvailTags(0) - 2
-                        branch(CurrentTagIndexInTB, j, Wcount, AvailTags(i + 2), CurrentTagIndexInWT, TempTagBigramIndex, i)
-                        CurrentTagIndexInTB = CurrentTagIndexInTB + 1
+                        branch(PathCount, j, Wcount, AvailTags(i + 2), TagBigramIndex, UnknownWord, i)
+                        PathCount = PathCount + 1
                     Next
                 End If
             End If
         Next
 
         ' Beam takes the count ByRef and sets it to BeamValue + 1.
-        If CurrentTagIndexInTB > BeamValue Then
-            Beam(CurrentTagIndexInTB, Wcount)
+        If PathCount > BeamValue Then
+            Beam(PathCount, Wcount)
         End If
 
         Wcount += 1
         index += 1
-In3:
+NextWord:
         ' An empty token, as from a double space, also ends the sentence.
-        If (NewText(index) <> Nothing) Then GoTo In2
+        If (NewText(index) <> Nothing) Then GoTo TagWord
         MaximizingResult()
         ' Starts at 1 to skip the Start sentinel; words are written as word<tag> with no
         ' separator.
