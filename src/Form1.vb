@@ -422,14 +422,13 @@ NextWord:
     ''' (2×4) gives 15 × 8 = 120. Highest gets the largest product.
     ''' </summary>
     Public Sub MaximizingResult()
-        Dim i, j, TempIndex As Integer
+        Dim i, j As Integer
         Dim MaxCal As Double
         For j = 0 To 200
             For i = 0 To 10000
                 ' The first path with an empty Start word ends the live paths; later paths keep
                 ' Calculation 0.
                 If Me.inputSentence(i)(0).WT.w1 = Nothing Then
-                    TempIndex = i
                     Exit For
                 End If
                 Calculation(i)(j) = inputSentence(i)(j).WT.count * inputSentence(i)(j).TB.count
@@ -475,7 +474,7 @@ NextWord:
     ''' Keeps the BeamValue + 1 paths with the largest products over positions 0 to i and moves them
     ''' to slots 0 to BeamValue.
     ''' </summary>
-    Private Sub Beam(ByRef emptyslot As Object, ByVal i As Object)
+    Private Sub Beam(ByRef emptyslot As Integer, ByVal i As Integer)
         emptyslot -= 1
         Dim CalculatedCount(emptyslot) As Double
         Dim tempCal As Double = 1
